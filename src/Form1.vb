@@ -65,6 +65,7 @@ Public Class Form1
         Timer1.Start()
         toolTip1.SetToolTip(Me, "Drag the corners of the window to get the pixel width.")
         Information_Form.Show()
+        AddHandler Information_Form.Button2.Click, AddressOf Button2_Click
 
     End Sub
 
