@@ -63,7 +63,7 @@ Public Class PixelMeasureTests
     Sub CopyButtonPutsWidthAndHeightOnClipboard()
         Dim f = OnUi(Function() App.Forms.Form1)
         WaitFor(Function() f.Width & ", " & f.Height, Function() f.wahs)
-        OnUi(Function() Send(App.Forms.Information_Form.Button2, "OnClick", EventArgs.Empty))
+        Ui.Send(Sub(state) App.Forms.Information_Form.Button2.PerformClick(), Nothing)
         Assert.Equal(OnUi(Function() f.Width & ", " & f.Height), OnUi(Function() Clipboard.GetText()))
     End Sub
 
@@ -117,7 +117,8 @@ Public Class PixelMeasureTests
         Dim f = OnUi(Function() App.Forms.Form1)
         Ui.Post(Sub(state) Send(f, "OnKeyPress", New KeyPressEventArgs("x"c)), Nothing)
         Ui.Post(Sub(state) Send(f, "OnKeyPress", New KeyPressEventArgs("K"c)), Nothing)
-        'A modal box still runs the calls that reach its thread, so these come after both key presses.
+        'A modal box still runs the calls that reach its thread, so these come after both key presses;
+        'Mono's message box keeps its text in msgbox_text.
         Dim boxes = OnUi(Function() Application.OpenForms.Cast(Of Form).Except({f, App.Forms.Information_Form}).ToArray())
         Dim text = boxes.Select(Function(box) box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)).ToArray()
         For Each box In boxes.Reverse()
