@@ -17,7 +17,7 @@ Public Class Form1
     Const WM_NCHITTEST As Integer = &H84
     Public widthVar As Integer
     Public heightVar As Integer
-    Public wahs As String
+    Public widthAndHeightText As String
     Public toolTip1 As New ToolTip()
 
 
@@ -57,7 +57,7 @@ Public Class Form1
         widthVar = Me.Width
         heightVar = Me.Height
         ' Kept for the clipboard copy, e.g. "165, 145".
-        wahs = widthVar.ToString + ", " + heightVar.ToString
+        widthAndHeightText = widthVar.ToString + ", " + heightVar.ToString
     End Sub
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -158,7 +158,7 @@ Public Class Form1
         End If
     End Sub
     Private Sub Button2_Click(sender As Object, e As EventArgs)
-        My.Computer.Clipboard.SetText(wahs)
+        My.Computer.Clipboard.SetText(widthAndHeightText)
     End Sub
 
     Private Sub Label4_Click(sender As Object, e As EventArgs)

@@ -62,7 +62,7 @@ Public Class PixelMeasureTests
     <Fact>
     Sub CopyButtonPutsWidthAndHeightOnClipboard()
         Dim f = OnUi(Function() App.Forms.Form1)
-        WaitFor(Function() f.Width & ", " & f.Height, Function() f.wahs)
+        WaitFor(Function() f.Width & ", " & f.Height, Function() f.widthAndHeightText)
         Ui.Send(Sub(state) App.Forms.Information_Form.Button2.PerformClick(), Nothing)
         Assert.Equal(OnUi(Function() f.Width & ", " & f.Height), OnUi(Function() Clipboard.GetText()))
     End Sub
