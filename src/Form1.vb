@@ -78,10 +78,6 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        Dim alt As Boolean = False
-        Dim startMS As Integer = 0
-        Dim endMS As Integer = 0
-        Dim stop_sound As Boolean = False
         ' True is -1, so &H27 And e.Control gives &H27 only while Ctrl is held and 0 otherwise;
         ' with Ctrl and Shift both held, the Ctrl cases match first and the window moves instead
         ' of resizing.
@@ -90,7 +86,6 @@ Public Class Form1
 
             Case &H27 And e.Control
                 'you can use "and" with a negative boolean
-                startMS = startMS + 1
                 Me.Location = New Point(Me.Location.X + 1, Me.Location.Y + 0)
                 e.Handled = True
             Case &H25 And e.Control
