@@ -78,39 +78,39 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        ' True is -1, so &H27 And e.Control gives &H27 only while Ctrl is held and 0 otherwise;
+        ' True is -1, so Keys.Right And e.Control is Keys.Right only while Ctrl is held and 0 otherwise;
         ' with Ctrl and Shift both held, the Ctrl cases match first and the window moves instead
         ' of resizing.
         Select Case e.KeyCode
             ' Ctrl + Arrow Case
 
-            Case &H27 And e.Control
+            Case Keys.Right And e.Control
                 'you can use "and" with a negative boolean
                 Me.Location = New Point(Me.Location.X + 1, Me.Location.Y + 0)
                 e.Handled = True
-            Case &H25 And e.Control
+            Case Keys.Left And e.Control
                 Me.Location = New Point(Me.Location.X - 1, Me.Location.Y + 0)
                 e.Handled = True
-            Case &H26 And e.Control
+            Case Keys.Up And e.Control
                 Me.Location = New Point(Me.Location.X + 0, Me.Location.Y - 1)
                 e.Handled = True
-            Case &H28 And e.Control
+            Case Keys.Down And e.Control
                 Me.Location = New Point(Me.Location.X + 0, Me.Location.Y + 1)
                 e.Handled = True
 
                 ' Shift + Arrow Case
-            Case &H27 And e.Shift
+            Case Keys.Right And e.Shift
                 'you can use "and" with a negative boolean
 
                 Me.Width = Me.Width + 1
                 e.Handled = True
-            Case &H25 And e.Shift
+            Case Keys.Left And e.Shift
                 Me.Width = Me.Width - 1
                 e.Handled = True
-            Case &H26 And e.Shift
+            Case Keys.Up And e.Shift
                 Me.Height = Me.Height - 1
                 e.Handled = True
-            Case &H28 And e.Shift
+            Case Keys.Down And e.Shift
                 Me.Height = Me.Height + 1
                 e.Handled = True
         End Select
